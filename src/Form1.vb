@@ -12,15 +12,22 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim aLines() As String
         Dim fLineState, fCurrVal
+        ' Mono raises Load again each time the window handle is recreated, as setting Opacity or
+        ' ShowInTaskbar does, so the form is set up on the first Load only.
+        Static fLoaded As Boolean
+        If fLoaded Then Exit Sub
+        fLoaded = True
         Try
             fSkypeExists = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\Skype\Phone", "SkypePath", Nothing)
             If fSkypeExists = "" Then
                 MsgBox("Skype is not installed on this computer. This software requires Skype. Please go to http://www.skype.com to install it and run the program again.")
                 Application.Exit()
+                Exit Sub
             End If
         Catch ex As Exception
             MsgBox("Skype is not installed on this computer. This software requires Skype. Please go to http://www.skype.com to install it and run the program again.")
             Application.Exit()
+            Exit Sub
         End Try
         If My.Computer.FileSystem.FileExists(sConfigFileName) Then
             fLineState = My.Computer.FileSystem.ReadAllText(sConfigFileName)
@@ -34,6 +41,7 @@ Public Class Form1
             Catch ex As Exception
                 MsgBox("Error! Could not create default configuration file. You might be running this program from a read-only media, or without write permissions. Please try running this from another folder, or as an administrator.")
                 Application.Exit()
+                Exit Sub
             End Try
             ' Shown only on first run, when no settings file exists yet.
             Dim vRespone = MsgBox("This is the TRIAL version of SkypeAndDown. If you find it useful, please consider supporting my efforts with a donation of just ONE dollar (via PayPal)", vbYesNo, "NAG...")
