@@ -40,8 +40,7 @@ Public Class Form1Tests
 
     <Fact>
     Sub ClickingAnHourCellTurnsItOffAndOn()
-        WriteWeek(Enumerable.Repeat(AllOn, 7).ToArray())
-        Dim f = StartForm()
+        Dim f = StartWithAllOn()
         ClickCell(f, 3, 5)
         Assert.Equal("Red|", Cell(f, 3, 5))
         ClickCell(f, 3, 5)
@@ -75,8 +74,7 @@ Public Class Form1Tests
 
     <Fact>
     Sub AboutAndHelpShowTheirMessages()
-        WriteWeek(Enumerable.Repeat(AllOn, 7).ToArray())
-        Dim f = StartForm()
+        Dim f = StartWithAllOn()
         f.ShowAbout.PerformClick()
         f.Help.PerformClick()
         Assert.Equal(2, Boxes.Count)
@@ -87,8 +85,7 @@ Public Class Form1Tests
 
     <Fact>
     Sub TheTrayMenuShowsTheWindowAndExitsAndClosingOrMinimizingHidesIt()
-        WriteWeek(Enumerable.Repeat(AllOn, 7).ToArray())
-        Dim f = StartForm()
+        Dim f = StartWithAllOn()
         Dim shown = Function() f.Visible AndAlso f.Opacity = 1 AndAlso f.ShowInTaskbar AndAlso Not f.NotifyIcon1.Visible
         Dim inTray = Function() Not f.Visible AndAlso f.NotifyIcon1.Visible
         f.SettingTSM.PerformClick()

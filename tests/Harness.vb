@@ -32,7 +32,7 @@ Public MustInherit Class Harness
         AddHandler Application.ThreadException, AddressOf OnThreadException
     End Sub
 
-    ' Nothing removes it. Flushed, so that a program in another domain or process reads it too.
+    ' Nothing removes it. Flushed, so that the program in a process of its own reads it too.
     Public Shared Sub SetSkypePath(value As String)
         Using key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\Skype\Phone")
             If value Is Nothing Then key.DeleteValue("SkypePath") Else key.SetValue("SkypePath", value)
@@ -67,6 +67,11 @@ Public MustInherit Class Harness
         Return f
     End Function
 
+    Public Function StartWithAllOn() As Form1
+        WriteWeek(Enumerable.Repeat(AllOn, 7).ToArray())
+        Return StartForm()
+    End Function
+
     ' Runs the program in a process of its own (ProgramRun) and returns the boxes it showed, or Nothing
     ' when it had not ended within ten seconds.
     Public Shared Function RunToExit(Optional clickExit As Boolean = False) As String()
@@ -74,7 +79,9 @@ Public MustInherit Class Harness
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         Using program = Process.Start(psi)
             program.BeginErrorReadLine()
-            Dim lines = program.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            Dim output = program.StandardOutput.ReadToEndAsync()
+            If Not program.WaitForExit(20000) Then program.Kill()
+            Dim lines = output.Result.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
             Return If(lines.LastOrDefault() = "ended", lines.Take(lines.Length - 1).ToArray(), Nothing)
         End Using
     End Function

@@ -4,11 +4,6 @@ Imports System.IO
 Public Class SkypeTests
     Inherits Harness
 
-    Function StartWithAllOn() As Form1
-        WriteWeek(Enumerable.Repeat(AllOn, 7).ToArray())
-        Return StartForm()
-    End Function
-
     <Fact>
     Sub LaunchSkypeFromTheButtonAndTheTrayMenu()
         Dim f = StartWithAllOn()
