@@ -20,11 +20,12 @@ Public MustInherit Class Harness
     Private ReadOnly Forms As New List(Of Form1)
     Private ReadOnly Errors As New List(Of Exception)
 
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("PATH", Stubs & ":" & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
     Public Sub New()
         Environment.CurrentDirectory = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
-        If Not Environment.GetEnvironmentVariable("PATH").StartsWith(Stubs) Then
-            Environment.SetEnvironmentVariable("PATH", Stubs & ":" & Environment.GetEnvironmentVariable("PATH"))
-        End If
         SetSkypePath(SkypeStandIn)
         KillSkype()
         AddHandler Answerer.Tick, Sub() AnswerBox(Boxes, Answer)

@@ -46,7 +46,8 @@ Public Class SkypeTests
             Try
                 ' Nothing changes before the hour.
                 Assert.False(PumpUntil(Function() SkypeRuns() <> before, 4))
-                Return PumpUntil(Function() SkypeRuns() <> before, 15) Xor before
+                PumpUntil(Function() SkypeRuns() <> before, 15)
+                Return SkypeRuns()
             Finally
                 program.Kill()
             End Try
