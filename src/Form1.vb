@@ -188,10 +188,14 @@ ByVal e As System.EventArgs) Handles Me.Resize
                                         ByVal myEventArgs As EventArgs) Handles Timer1.Tick
         Dim fNow As String
         fNow = Format(Now(), "HH:mm:ss")
+        ' The hour last acted on; at first the hour a second before this tick, so that the start acts
+        ' only on a tick at HH:00:00.
+        Static sLastHour As String = Format(Now().AddSeconds(-1), "HH")
         For a = 0 To 23
-            ' Acts only on the one-second tick whose time reads exactly HH:00:00. Between those
-            ' ticks the program is neither started nor closed.
-            If TimeGrid.Item(0, a).Value & ":00" = fNow Then
+            ' Acts on the first tick of each hour, even when a late tick or a jump of the clock
+            ' misses HH:00:00. Between those ticks the program is neither started nor closed.
+            If TimeGrid.Item(0, a).Value = Mid(fNow, 1, 3) & "00" AndAlso Mid(fNow, 1, 2) <> sLastHour Then
+                sLastHour = Mid(fNow, 1, 2)
                 ' Find and adjust day of week...
                 Dim fRealDay = Microsoft.VisualBasic.Weekday(Now, vbSunday) - 1
                 If fRealDay = 0 Then fRealDay = 7
@@ -234,7 +238,11 @@ ByVal e As System.EventArgs) Handles Me.Resize
         ' Uses the path read from the registry during load.
         Dim si As New ProcessStartInfo(fSkypeExists)
         si.WindowStyle = ProcessWindowStyle.Minimized
-        System.Diagnostics.Process.Start(si)
+        Try
+            System.Diagnostics.Process.Start(si)
+        Catch ex As Exception
+            MsgBox("Skype is not installed on this computer. This software requires Skype. Please go to http://www.skype.com to install it and run the program again.")
+        End Try
     End Sub
     Private Sub KillSkype()
         Dim MyProcess As Process

@@ -13,6 +13,9 @@ Public Class SkypeTests
             Assert.True(PumpUntil(AddressOf SkypeRuns))
             KillSkype()
         Next
+        SetSkypePath(Path.Combine(Stubs, "Skype", "Gone"))
+        StartWithAllOn().RunSkype.PerformClick()
+        Assert.StartsWith("WindowsApplication2|Skype is not installed on this computer.", Boxes.Last())
     End Sub
 
     <Fact>
@@ -37,18 +40,29 @@ Public Class SkypeTests
         Assert.True(PumpUntil(Function() state() = "False False True True"))
     End Sub
 
-    ' Runs the built program under faketime from startAt, in this test's folder, until Skype's state
-    ' has changed after the full hour; returns whether Skype then runs.
-    Function SkypeRunsAfterTheFullHour(startAt As String) As Boolean
+    ' Runs the built program, in this test's folder, on a clock that starts at startAt (Debian's
+    ' libfaketime reads it from a file), until Skype's state has changed after the full hour; returns
+    ' whether Skype then runs. With overTheHour the clock jumps to 10 s after startAt, as after a sleep,
+    ' so that no tick reads HH:00:00.
+    Function SkypeRunsAfterTheFullHour(startAt As String, Optional overTheHour As Boolean = False) As Boolean
         Dim before = SkypeRuns()
-        Dim psi As New ProcessStartInfo("faketime", """" & startAt & """ mono """ & Path.Combine(AppContext.BaseDirectory, "WindowsApplication2.exe") & """") With {.UseShellExecute = False}
+        Dim clock = Path.GetFullPath("clock")
+        File.WriteAllText(clock, "@" & startAt)
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppContext.BaseDirectory, "WindowsApplication2.exe") & """") With {.UseShellExecute = False}
+        psi.EnvironmentVariables("LD_PRELOAD") = "/usr/lib/x86_64-linux-gnu/faketime/libfaketime.so.1"
+        psi.EnvironmentVariables("FAKETIME_TIMESTAMP_FILE") = clock
+        psi.EnvironmentVariables("FAKETIME_NO_CACHE") = "1"
         Using program = Process.Start(psi)
             Try
                 ' Nothing changes before the hour.
                 Assert.False(PumpUntil(Function() SkypeRuns() <> before, 4))
+                If overTheHour Then File.WriteAllText(clock, "@" & CDate(startAt).AddSeconds(10).ToString("yyyy-MM-dd HH:mm:ss"))
                 PumpUntil(Function() SkypeRuns() <> before, 15)
                 Return SkypeRuns()
             Finally
+                ' Skype first, and gone, while the program that launched it can still reap it.
+                KillSkype()
+                PumpUntil(Function() Not SkypeRuns())
                 program.Kill()
             End Try
         End Using
@@ -59,6 +73,7 @@ Public Class SkypeTests
         ' 2026-12-13 is a Sunday, the last line; only its 09:00 is on.
         WriteWeek(AllOff, AllOff, AllOff, AllOff, AllOff, AllOff, AllOff.Substring(0, 18) & "1," & AllOff.Substring(20))
         Assert.True(SkypeRunsAfterTheFullHour("2026-12-13 08:59:52"))
+        Assert.True(SkypeRunsAfterTheFullHour("2026-12-13 08:59:52", overTheHour:=True))
     End Sub
 
     <Fact>
