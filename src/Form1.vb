@@ -5,7 +5,7 @@ Public Class Form1
     Dim fSkypeExists
     Dim sBuyURL = "http://www.samporter.example/apps/Buy.html"
 
-    Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles TimeGrid.CellContentClick
+    Private Sub TimeGrid_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles TimeGrid.CellContentClick
 
     End Sub
 
@@ -94,7 +94,7 @@ Public Class Form1
         End Try
 
     End Sub
-    Private Sub dataGridView1_CellClick(ByVal sender As System.Object, _
+    Private Sub TimeGrid_CellClick(ByVal sender As System.Object, _
                     ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) _
             Handles TimeGrid.CellClick
         ' Row -1 is the header and column 0 holds the time labels. Neither is an hour toggle.
@@ -171,11 +171,11 @@ ByVal e As System.EventArgs) Handles Me.Resize
         End If
     End Sub
 
-    Private Sub ToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitTSM.Click
+    Private Sub ExitTSM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitTSM.Click
         Application.Exit()
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingTSM.Click
+    Private Sub SettingTSM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingTSM.Click
         Me.Show()
         NotifyIcon1.Visible = False
 
@@ -255,7 +255,7 @@ ByVal e As System.EventArgs) Handles Me.Resize
         Next MyProcess
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseSkype.Click
+    Private Sub CloseSkype_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseSkype.Click
         KillSkype()
     End Sub
 
@@ -276,14 +276,14 @@ ByVal e As System.EventArgs) Handles Me.Resize
         If c = 0 Then Return (0) Else Return (1)
     End Function
 
-    Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LaunchSkypeTSM.Click
+    Private Sub LaunchSkypeTSM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LaunchSkypeTSM.Click
         LaunchSkype()
     End Sub
     Private Sub KillSkypeTSM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KillSkypeTSM.Click
         KillSkype()
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         System.Diagnostics.Process.Start(sBuyURL)
     End Sub
 End Class

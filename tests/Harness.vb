@@ -114,7 +114,7 @@ Public MustInherit Class Harness
         If row >= 0 Then
             GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.TimeGrid, {args})
         Else
-            GetType(Form1).GetMethod("dataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f.TimeGrid, args})
+            GetType(Form1).GetMethod("TimeGrid_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f.TimeGrid, args})
         End If
     End Sub
 
