@@ -2,7 +2,7 @@ Imports System.IO
 
 Public Class Form1
     Dim sConfigFileName = "SkypeAndDownConfig.ini"
-    Dim fSkypeExists
+    Dim fSkypePath
     Dim sBuyURL = "http://www.samporter.example/apps/Buy.html"
 
     Private Sub TimeGrid_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles TimeGrid.CellContentClick
@@ -18,8 +18,8 @@ Public Class Form1
         If fLoaded Then Exit Sub
         fLoaded = True
         Try
-            fSkypeExists = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\Skype\Phone", "SkypePath", Nothing)
-            If fSkypeExists = "" Then
+            fSkypePath = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\Skype\Phone", "SkypePath", Nothing)
+            If fSkypePath = "" Then
                 MsgBox("Skype is not installed on this computer. This software requires Skype. Please go to http://www.skype.com to install it and run the program again.")
                 Application.Exit()
                 Exit Sub
@@ -85,9 +85,9 @@ Public Class Form1
     End Sub
     Sub CheckSkype()
         Try
-            Dim fSkypeExists
-            fSkypeExists = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Skype\aPhone", "SkypePath", Nothing)
-            MsgBox(fSkypeExists)
+            Dim fSkypePath
+            fSkypePath = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Skype\aPhone", "SkypePath", Nothing)
+            MsgBox(fSkypePath)
         Catch ex As Exception
             MsgBox("Skype is not installed on this computer. This software requires Skype. Please go to http://www.skype.com to install it and run the program again.")
             Application.Exit()
@@ -236,7 +236,7 @@ ByVal e As System.EventArgs) Handles Me.Resize
     End Sub
     Private Sub LaunchSkype()
         ' Uses the path read from the registry during load.
-        Dim si As New ProcessStartInfo(fSkypeExists)
+        Dim si As New ProcessStartInfo(fSkypePath)
         si.WindowStyle = ProcessWindowStyle.Minimized
         Try
             System.Diagnostics.Process.Start(si)
