@@ -246,7 +246,6 @@ ByVal e As System.EventArgs) Handles Me.Resize
     End Sub
     Private Sub KillSkype()
         Dim MyProcess As Process
-        Dim c As Integer = 0
         For Each MyProcess In Process.GetProcessesByName("Skype")
             ' Kill the process.
             If Not MyProcess.CloseMainWindow() Then
